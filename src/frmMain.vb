@@ -66,7 +66,7 @@ Public Class frmMain
         If IO.File.Exists(Environment.CurrentDirectory + "\Focus_CGMA.exe") Then
             chkCGMA.Enabled = False
         End If
-        If IO.File.Exists(Environment.CurrentDirectory + "\Focus_Billing.exe") Then
+        If IO.File.Exists(Environment.CurrentDirectory + "\Focus_Accounts.exe") Then
             chkBilling.Enabled = False
         End If
         If IO.File.Exists(Environment.CurrentDirectory + "\Focus_EGMA.exe") Then
