@@ -52,6 +52,7 @@ Public Class Site
     Public Sub Dispose() Implements IDisposable.Dispose
         server.Stop()
         Environment.CurrentDirectory = previousDirectory
+        Directory.Delete(Root, True)
     End Sub
 
     ''' <summary>
