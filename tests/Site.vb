@@ -14,12 +14,13 @@ Public Class Site
 
     Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Public ReadOnly InstallFolder As String = Path.Combine(Root, "install")
+    Public ReadOnly Served As String = Path.Combine(Root, "site", "focus", "ERP")
     Public ReadOnly Port As Integer
     Private ReadOnly server As UpdateSiteServer
     Private ReadOnly previousDirectory As String = Environment.CurrentDirectory
 
     Public Sub New()
-        Directory.CreateDirectory(Path.Combine(Root, "site", "focus", "ERP", "DLLs"))
+        Directory.CreateDirectory(Path.Combine(Served, "DLLs"))
         Directory.CreateDirectory(InstallFolder)
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
@@ -37,7 +38,7 @@ Public Class Site
     Public Function Serve(ByVal name As String, ByVal size As Integer) As Byte()
         Dim bytes(size - 1) As Byte
         Call New Random(size).NextBytes(bytes)
-        File.WriteAllBytes(Path.Combine(Root, "site", "focus", "ERP", name), bytes)
+        File.WriteAllBytes(Path.Combine(Served, name), bytes)
         Return bytes
     End Function
 

@@ -25,7 +25,7 @@ Public Class UpdateTests
     <Fact>
     Public Sub UpdateReplacesFocusERPExeAndKeepsTheOldOne()
         Using site As New Site()
-            File.WriteAllText(Path.Combine(site.Root, "site", "focus", "ERP", "GetFocVersion.asp"), "99.0.0.0")
+            File.WriteAllText(Path.Combine(site.Served, "GetFocVersion.asp"), "99.0.0.0")
             Dim served As Byte() = site.Serve("FocusERP.exe", 150000)
             File.WriteAllText(site.Installed("FocusERP.exe"), "old")
             Dim start As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FocusERPModulesDeployment.exe") & """")
