@@ -54,7 +54,10 @@ h01:
 110:             End If
 120:
 130:         End If
-140:
+140:         If cancelled = True Then
+150:             Me.Close()
+155:             Exit Sub
+157:         End If
 160:         MsgBox("Exe Updated successfully. You may please run the program again", MsgBoxStyle.Information, drName)
 170:         End
 180:     End Sub
@@ -89,7 +92,10 @@ h01:
 70:
 80:         Me.Invoke(changeT, New Object() {fileSize, 0, 0, 0})
 90:
-100:         Dim fs As New FileStream(whereToSave, FileMode.Create)
+95:         Dim fs As FileStream = Nothing
+97:         Dim failed As Boolean = False
+        Try
+100:         fs = New FileStream(whereToSave, FileMode.Create)
 120:
 130:         Dim sw As New Stopwatch
 140:         Dim speed As Double = -1
@@ -105,7 +111,7 @@ h01:
 240:             receive = webResponse.GetResponseStream.Read(buffer, 0, 4096)
 250:
 260:             position += receive
-270:             percent = CShort((CLng(position) * 100) / fileSize)
+270:             If fileSize > 0 Then percent = CShort((CLng(position) * 100) / fileSize)
 280:
 290:             Me.Invoke(changeT, New Object() {fileSize, position, percent, speed})
 300:             If receive = 0 Then Exit Do
@@ -115,16 +121,21 @@ h01:
 340:
 350:             increment += 1
 360:             If increment >= 5 Then
-380:                 speed = (20 * 1024) / (sw.ElapsedMilliseconds / 1000)
+380:                 If sw.ElapsedMilliseconds > 0 Then speed = (20 * 1024) / (sw.ElapsedMilliseconds / 1000)
 390:                 sw.Reset()
 400:                 increment = 0
 410:             End If
 420:         Loop
-430:
+            'a connection closed early ends the reads short of the length the server gave
+425:         failed = fileSize > 0 AndAlso position < fileSize
+        Catch ex As Exception
+            failed = True
+        Finally
 440:         webResponse.GetResponseStream.Close()
-450:         fs.Close()
-460:
-470:         If BackgroundWorker1.CancellationPending = True Then
+450:         If fs IsNot Nothing Then fs.Close()
+        End Try
+460:         If failed = True Then MessageBox.Show("An error occurred while downloading file.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+470:         If failed = True OrElse BackgroundWorker1.CancellationPending = True Then
 480:             File.Delete(whereToSave)
 490:             Dim complete As New DownloadCompleteSafe(AddressOf DownloadComplete)
 500:             Me.Invoke(complete, New Object() {True})

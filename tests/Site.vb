@@ -1,6 +1,7 @@
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Reflection
+Imports System.Text
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -89,5 +90,38 @@ Public Class Site
             box.Checked = True
         Next
         Return Pump(AddressOf form.btnInstall.PerformClick, Function(seen) seen.Contains("Installation completed successfully!"))
+    End Function
+
+    ''' <summary>
+    ''' A site that answers the requests for name with head and body, reset by the site after the body when reset holds,
+    ''' and any other request with the version 99.0.0.0.
+    ''' </summary>
+    Public Shared Function AnswerEachRequest(ByVal name As String, ByVal head As String, ByVal body As Byte(), ByVal reset As Boolean) As TcpListener
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim serve As New Thread(
+            Sub()
+                Try
+                    Do
+                        Using client As TcpClient = listener.AcceptTcpClient()
+                            Dim reader As New StreamReader(client.GetStream())
+                            Dim isAsked As Boolean = reader.ReadLine().Contains(name)
+                            Do While reader.ReadLine() <> ""
+                            Loop
+                            Dim answer As Byte() = Encoding.ASCII.GetBytes(If(isAsked, head, "HTTP/1.0 200 OK") & vbCrLf & vbCrLf & If(isAsked, "", "99.0.0.0")).Concat(If(isAsked, body, {})).ToArray()
+                            client.GetStream().Write(answer, 0, answer.Length)
+                            If isAsked AndAlso reset Then
+                                Thread.Sleep(500)
+                                client.LingerState = New LingerOption(True, 0)
+                            End If
+                        End Using
+                    Loop
+                Catch ex As SocketException
+                    'stopped
+                End Try
+            End Sub)
+        serve.IsBackground = True
+        serve.Start()
+        Return listener
     End Function
 End Class
