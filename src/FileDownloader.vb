@@ -109,6 +109,8 @@ Public Class FileDownloader
                                 context.Send(Sub(state) RaiseEvent ProgressChanged(Me, EventArgs.Empty), Nothing)
                                 count = source.Read(buffer, 0, buffer.Length)
                             Loop
+                            'a connection closed early ends the reads short of the length the server gave
+                            If CurrentFileSize > 0 AndAlso currentFileProgress < CurrentFileSize Then Throw New IOException("The connection closed before the whole file came.")
                         End Using
                     Catch
                         IO.File.Delete(target)

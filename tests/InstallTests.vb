@@ -1,3 +1,6 @@
+Imports System.Net
+Imports System.Net.Sockets
+
 Public Class InstallTests
 
     <Fact>
@@ -23,6 +26,23 @@ Public Class InstallTests
             Assert.Equal("File size: 2.00 KB", form.Label3.Text)
             Assert.Equal(100, form.ProgressBar1.Value)
             Assert.Equal("Close", form.btnInstall.Text)
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InstallLeavesOutAModuleCutShortOfItsLength()
+        Using site As New Site()
+            Dim form As New frmMain()
+            Site.Pump(AddressOf form.Show, Function(boxes) form.Visible)
+            Dim answers As TcpListener = Site.AnswerEachRequest("Focus_Docs.exe", "HTTP/1.0 200 OK" & vbCrLf & "Content-Length: 150000", New Byte(49999) {}, False)
+            FileURL = "localhost:" & CType(answers.LocalEndpoint, IPEndPoint).Port
+
+            Site.Install(form, form.chkDocs)
+            answers.Stop()
+
+            Assert.False(File.Exists(site.Installed("Focus_Docs.exe")))
+            Assert.Equal("99.0.0.0", File.ReadAllText(site.Installed("itextsharp.dll")))
             form.Close()
         End Using
     End Sub
