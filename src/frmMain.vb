@@ -29,7 +29,7 @@ Public Class frmMain
                 newVersion = Client.DownloadString("http://" & FileURL & "/focus/ERP/GetFocVersion.asp")
 
                 If newVersion <> "" And curVersion <> newVersion Then
-                    If MsgBox("New Update is available! you want to update now?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, drName) = MsgBoxResult.Yes Then
+                    If MsgBox("New Update is available! you want to update now?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, drName) = MsgBoxResult.Yes Then
                         frmExeUpdate.ShowDialog()
 
                     End If
