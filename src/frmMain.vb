@@ -90,8 +90,6 @@ Public Class frmMain
 
     Private Sub btnInstall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInstall.Click
         If btnInstall.Text <> "Close" Then
-            Dim downloader = Me.downloader
-
             Dim dllUrl = "http://" & FileURL & "/focus/ERP/DLLs/"
             downloader.LocalDirectory = Environment.CurrentDirectory
             If Not System.IO.File.Exists(Environment.CurrentDirectory + "\itextsharp.xmlworker.dll") Then downloader.Files.Add(New FileDownloader.FileInfo(dllUrl + "itextsharp.xmlworker.dll"))
@@ -136,8 +134,6 @@ Public Class frmMain
             Else
                 Me.Dispose()
             End If
-
-            downloader = Nothing
         Else
             Environment.Exit(7)
         End If
